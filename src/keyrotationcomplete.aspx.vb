@@ -108,8 +108,7 @@ Public Class admin_encryptionkeys_keyrotationcomplete
     ''' length puts the extra character in the second half.
     ''' </summary>
     Public Shared Sub SplitKeysIntoSecrets_FIPS()
-        Dim halfWayPoint, counter As Integer
-        counter = 0
+        Dim halfWayPoint As Integer
 
         Dim multiSecret As String = Crypto.ToHexString(HttpContext.Current.Session("NewEncryptionKey"))
         halfWayPoint = multiSecret.Length \ 2
@@ -129,11 +128,7 @@ Public Class admin_encryptionkeys_keyrotationcomplete
     Public Shared Sub UpdateKeysInSystemSettings()
         Dim cmd As OleDb.OleDbCommand
         Dim sc As OleDb.OleDbConnection
-        Dim Rows As Integer
         Dim strSQL As String
-        Dim strPaswordIDs As String = ""
-        strSQL = ""
-        Rows = 0
 
         ' The provider is prepended here, so the configured connection string supplies the rest.
         sc = New OleDb.OleDbConnection("Provider=SQLNCLI11;" & ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
@@ -148,7 +143,7 @@ Public Class admin_encryptionkeys_keyrotationcomplete
         cmd.Parameters.AddWithValue("Secret4", HttpContext.Current.Session("Secret4"))
 
         sc.Open()
-        Rows = cmd.ExecuteNonQuery()
+        cmd.ExecuteNonQuery()
         sc.Close()
 
         cmd.Dispose()
