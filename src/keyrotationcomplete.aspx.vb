@@ -50,7 +50,7 @@ Public Class admin_encryptionkeys_keyrotationcomplete
             UpdateKeysInSystemSettings()
             ' Database before configuration. Saving web.config restarts the application, so it
             ' goes last.
-            UpdateSecertsWebConfigFile()
+            UpdateSecretsWebConfigFile()
 
             Session("LastActiveSessionTime") = Common.GetCurrentDateTime()
         End If
@@ -150,7 +150,7 @@ Public Class admin_encryptionkeys_keyrotationcomplete
         sc.Dispose()
     End Sub
 
-    Public Shared Sub UpdateSecertsWebConfigFile()
+    Public Shared Sub UpdateSecretsWebConfigFile()
         Dim webConfig As System.Configuration.Configuration = Web.Configuration.WebConfigurationManager.OpenWebConfiguration(HttpContext.Current.Request.ApplicationPath)
 
         ' Remove first so Add creates a fresh entry rather than combining with an existing key.
